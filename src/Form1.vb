@@ -142,9 +142,9 @@ Public Class Form1
                 Else
                     Exit Sub
                 End If
-                ' Ensures a trailing backslash so that file names can be appended directly.
+                ' Ensures a trailing directory separator so that file names can be appended directly.
                 ' Command2 builds paths from TextBox1 this way.
-                spath = spath & IIf(Strings.Right(spath, 1) = "\", "", "\")
+                spath = spath & IIf(Strings.Right(spath, 1) = System.IO.Path.DirectorySeparatorChar, "", System.IO.Path.DirectorySeparatorChar)
                 TextBox1.Text = spath
                 ShouSuo(spath)
             Else
@@ -161,7 +161,7 @@ Public Class Form1
                 ' Dir returns only the file name, so removing it from the first full path leaves
                 ' the folder. "C:\pics\a.jpg" becomes "C:\pics\".
                 spath = Replace(fileToBeImported(1), Dir(fileToBeImported(1)), "")
-                spath = spath & IIf(Strings.Right(spath, 1) = "\", "", "\")
+                spath = spath & IIf(Strings.Right(spath, 1) = System.IO.Path.DirectorySeparatorChar, "", System.IO.Path.DirectorySeparatorChar)
                 TextBox1.Text = spath
 
                 ' A multi-select GetOpenFilename returns a 1-based array, so UBound equals the
@@ -205,7 +205,7 @@ Public Class Form1
             Else
                 Exit Sub
             End If
-            spath = spath & IIf(Strings.Right(spath, 1) = "\", "", "\")
+            spath = spath & IIf(Strings.Right(spath, 1) = System.IO.Path.DirectorySeparatorChar, "", System.IO.Path.DirectorySeparatorChar)
             TextBox1.Text = spath
             Command2.Enabled = True
             Command3.Enabled = True
@@ -221,8 +221,8 @@ Public Class Form1
     ''' </summary>
     Sub ShouSuo(ByVal PathStr As String)
         Dim ArrC(0) As String '存放子文件夹数组
-        If Strings.Right(PathStr, 1) <> "\" Then
-            PathStr = PathStr & "\"
+        If Strings.Right(PathStr, 1) <> System.IO.Path.DirectorySeparatorChar Then
+            PathStr = PathStr & System.IO.Path.DirectorySeparatorChar
         End If
         Dim Drc As String, Dnum As Long, I As Long
         ' The Directory attribute returns folders as well as normal files. Hidden and system

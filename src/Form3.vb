@@ -77,8 +77,8 @@ Public Class Form3
                         Exit Sub
                     End If
                 End With
-                ' Ensures a trailing backslash so the folder and file name join into one path.
-                PathShp = PathShp & IIf(Strings.Right(PathShp, 1) = "\", "", "\")
+                ' Ensures a trailing directory separator so the folder and file name join into one path.
+                PathShp = PathShp & IIf(Strings.Right(PathShp, 1) = System.IO.Path.DirectorySeparatorChar, "", System.IO.Path.DirectorySeparatorChar)
                 Dim a As Object
                 ' The first extension with any file in the folder wins; every name in this run is
                 ' looked up with that extension only.
