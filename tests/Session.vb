@@ -25,14 +25,14 @@ Module Session
     ''' <summary>Starts the add-in and passes its trial gate by the test's own call.</summary>
     Public Sub StartBehindGate()
         Start()
-        SetGate(True)
+        SetGate(True, True)
     End Sub
 
     ' Module1 is set up from Globals.ThisAddIn when it is first touched, and a method that touches its
     ' fields may set it up as soon as it is compiled: these two are called only after a start.
-    Public Sub SetGate(ByVal passed As Boolean)
-        Module1.blll = passed
-        Module1.bl = passed
+    Public Sub SetGate(ByVal blll As Boolean, ByVal bl As Boolean)
+        Module1.blll = blll
+        Module1.bl = bl
     End Sub
 
     Public Function Gate() As Boolean()
