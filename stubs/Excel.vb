@@ -18,7 +18,6 @@ Namespace Microsoft.Office.Interop.Excel
     End Enum
 
     Public Enum XlLookAt
-        xlWhole = 1
         xlPart = 2
     End Enum
 
@@ -62,7 +61,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         ' Writes the title and filter, then reads paths one a line up to an empty line. Returns
-        ' False when none is given, else a 1-based array of them (or the one path).
+        ' False when none is given, else a 1-based array of them.
         Public Function GetOpenFilename(Optional ByVal FileFilter As Object = Nothing, Optional ByVal FilterIndex As Object = Nothing, Optional ByVal Title As Object = Nothing, Optional ByVal ButtonText As Object = Nothing, Optional ByVal MultiSelect As Object = False) As Object
             Console.WriteLine(Title & " [" & FileFilter & "]")
             Dim paths As New List(Of String)
@@ -72,7 +71,6 @@ Namespace Microsoft.Office.Interop.Excel
                 line = Console.ReadLine()
             Loop
             If paths.Count = 0 Then Return False
-            If Not MultiSelect Then Return paths(0)
             Dim chosen As Array = Array.CreateInstance(GetType(Object), New Integer() {paths.Count}, New Integer() {1})
             For i As Integer = 0 To paths.Count - 1
                 chosen.SetValue(paths(i), i + 1)
@@ -389,16 +387,13 @@ Namespace Microsoft.Office.Interop.Excel
             Sheet.Owner.ActiveCell = Cell(Row1, Col1)
         End Sub
 
+        ' Replaces What within the text of every cell (xlPart).
         Public Function Replace(ByVal What As String, ByVal Replacement As String, Optional ByVal LookAt As XlLookAt = XlLookAt.xlPart, Optional ByVal SearchOrder As Object = Nothing, Optional ByVal MatchCase As Boolean = False) As Boolean
             Dim compare As CompareMethod = If(MatchCase, CompareMethod.Binary, CompareMethod.Text)
             For Each p In Sheet.Values.ToList()
                 Dim r As Integer = CInt(p.Key \ Application.ColumnCount) + 1, c As Integer = CInt(p.Key Mod Application.ColumnCount) + 1
                 If r < Row1 OrElse r > Row2 OrElse c < Col1 OrElse c > Col2 OrElse Not TypeOf p.Value Is String Then Continue For
-                If LookAt = XlLookAt.xlPart Then
-                    Cell(r, c).Value = Strings.Replace(p.Value, What, Replacement, Compare:=compare)
-                ElseIf String.Compare(p.Value, What, Not MatchCase) = 0 Then
-                    Cell(r, c).Value = Replacement
-                End If
+                Cell(r, c).Value = Strings.Replace(p.Value, What, Replacement, Compare:=compare)
             Next
             Return True
         End Function

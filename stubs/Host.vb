@@ -32,7 +32,7 @@ Module Host
 
         Dim addInType As Type = Assembly.LoadFrom(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PicBBX.dll")).GetType("PicBBX.ThisAddIn")
         Dim addIn As IRibbonExtensibility = Activator.CreateInstance(addInType, app)
-        Dim ribbon As New Form With {.Text = "Excel", .AutoSize = True}
+        Dim ribbon As New Form With {.Text = "Excel", .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
         Dim buttons As New FlowLayoutPanel With {.AutoSize = True}
         For Each button As XElement In XDocument.Parse(addIn.GetCustomUI("Microsoft.Excel.Workbook")).Descendants().Where(Function(x) x.Name.LocalName = "button")
             Dim control As New RibbonControl With {.Id = button.@id}
