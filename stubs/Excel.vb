@@ -127,13 +127,13 @@ Namespace Microsoft.Office.Interop.Excel
             Return CLng(row - 1) * Application.ColumnCount + column - 1
         End Function
 
-        ' Rows and columns in points.
+        ' A row's height in points, a column's width in characters.
         Friend Function RowHeight(ByVal row As Integer) As Double
             Return If(RowHeights.ContainsKey(row), RowHeights(row), DefaultRowHeight)
         End Function
 
         Friend Function ColumnWidth(ByVal column As Integer) As Double
-            Return ToPoints(If(ColumnWidths.ContainsKey(column), ColumnWidths(column), DefaultColumnWidth))
+            Return If(ColumnWidths.ContainsKey(column), ColumnWidths(column), DefaultColumnWidth)
         End Function
 
         Friend Shared Function ToPoints(ByVal characters As Double) As Double
@@ -325,7 +325,7 @@ Namespace Microsoft.Office.Interop.Excel
         ' The first column's width in characters; setting it sets every column's.
         Public Property ColumnWidth As Double
             Get
-                Return If(Sheet.ColumnWidths.ContainsKey(Col1), Sheet.ColumnWidths(Col1), Worksheet.DefaultColumnWidth)
+                Return Sheet.ColumnWidth(Col1)
             End Get
             Set(ByVal value As Double)
                 For c As Integer = Col1 To Col2
@@ -368,18 +368,18 @@ Namespace Microsoft.Office.Interop.Excel
                 Next
             Else
                 For c As Integer = Col1 To Col2
-                    Dim longest As Integer = (From v In CellValues(c, c) Select Len(CStr(v))).DefaultIfEmpty(0).Max()
+                    Dim longest As Integer = (From h In New Range(Sheet, Row1, c, Row2, c).HeldCells() Select Len(CStr(h.Value))).DefaultIfEmpty(0).Max()
                     If longest > 0 Then Sheet.ColumnWidths(c) = longest
                 Next
             End If
         End Sub
 
-        ' The values held in this range's rows, in columns fromColumn to toColumn.
-        Friend Function CellValues(ByVal fromColumn As Integer, ByVal toColumn As Integer) As IEnumerable(Of Object)
-            Return From p In Sheet.Values
-                   Let r = CInt(p.Key \ Application.ColumnCount) + 1, c = CInt(p.Key Mod Application.ColumnCount) + 1
-                   Where r >= Row1 AndAlso r <= Row2 AndAlso c >= fromColumn AndAlso c <= toColumn
-                   Select p.Value
+        ' The cells of this range that hold a value, each with its value.
+        Friend Function HeldCells() As List(Of KeyValuePair(Of Range, Object))
+            Return (From p In Sheet.Values
+                    Let r = CInt(p.Key \ Application.ColumnCount) + 1, c = CInt(p.Key Mod Application.ColumnCount) + 1
+                    Where r >= Row1 AndAlso r <= Row2 AndAlso c >= Col1 AndAlso c <= Col2
+                    Select New KeyValuePair(Of Range, Object)(Cell(r, c), p.Value)).ToList()
         End Function
 
         Public Sub [Select]()
@@ -390,10 +390,8 @@ Namespace Microsoft.Office.Interop.Excel
         ' Replaces What within the text of every cell (xlPart).
         Public Function Replace(ByVal What As String, ByVal Replacement As String, Optional ByVal LookAt As XlLookAt = XlLookAt.xlPart, Optional ByVal SearchOrder As Object = Nothing, Optional ByVal MatchCase As Boolean = False) As Boolean
             Dim compare As CompareMethod = If(MatchCase, CompareMethod.Binary, CompareMethod.Text)
-            For Each p In Sheet.Values.ToList()
-                Dim r As Integer = CInt(p.Key \ Application.ColumnCount) + 1, c As Integer = CInt(p.Key Mod Application.ColumnCount) + 1
-                If r < Row1 OrElse r > Row2 OrElse c < Col1 OrElse c > Col2 OrElse Not TypeOf p.Value Is String Then Continue For
-                Cell(r, c).Value = Strings.Replace(p.Value, What, Replacement, Compare:=compare)
+            For Each held In HeldCells()
+                If TypeOf held.Value Is String Then held.Key.Value = Strings.Replace(held.Value, What, Replacement, Compare:=compare)
             Next
             Return True
         End Function
@@ -535,7 +533,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Public Function CountA(ByVal Arg1 As Range) As Double
-            Return Arg1.CellValues(Arg1.Column, Arg1.Column + Arg1.Columns.Count - 1).Count()
+            Return Arg1.HeldCells().Count
         End Function
     End Class
 
