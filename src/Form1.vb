@@ -470,7 +470,7 @@ Public Class Form1
                 Exit Sub
             End If
             If suo.Checked = True Then ' 如果是锁定纵横比
-                If Strings.Len(PicHeight.Text) = 0 Then
+                If Strings.Len(IIf(HengXiang.Checked = True, PicWidth.Text, PicHeight.Text)) = 0 Then
                     MsgBox("请指图片高度", vbInformation + vbOKOnly, "友情提示")
                     Exit Sub
                 End If

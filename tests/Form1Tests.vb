@@ -169,6 +169,19 @@ Public Class Form1Tests
         Assert.Equal({54.03, 100, 25, 50}, Picture(sheet, 2), New RoundedComparer)
         Assert.Equal(10.5, sheet.Range("B1").ColumnWidth)
         Assert.False(f.Visible)
+
+        ' Along a row with the ratio locked, the width drives the size: heights 50 / (40 / 30) = 37.5 and 100.
+        sheet = NewSheet("A1:C1", "a", "b", "x")
+        f = Open(Of Form1)("AAA")
+        f.Option5.Checked = True
+        Answering(folder, Sub() f.Button1.PerformClick())
+        f.PicWidth.Text = ""
+        Assert.Single(Answering("", Sub() f.Command2.PerformClick()))
+        f.PicWidth.Text = "50"
+        Assert.Empty(Answering("", Sub() f.Command2.PerformClick()))
+        Assert.Equal({0, 13.5, 50, 37.5}, Picture(sheet, 1), New RoundedComparer)
+        Assert.Equal({51.75, 13.5, 50, 100}, Picture(sheet, 2), New RoundedComparer)
+        Assert.Equal(100.0, sheet.Range("A2").RowHeight)
     End Sub
 End Class
 
