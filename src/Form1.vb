@@ -108,26 +108,25 @@ Public Class Form1
         '警惕错误
         On Error Resume Next
         ' Lets Excel's own dialogs appear above this form. It is set back at the end of the
-        ' method.
+        ' method and on every early exit.
         TopMost = False '取消总在最前
 
         If APP.ActiveSheet.ProtectContents = True Then
             MsgBox("工作表已保护,本程序拒绝执行！", 64, "示例作者（QQ:10000000）")
-            Exit Sub
+            TopMost = True : Exit Sub
         End If
 
         If TypeName(APP.Selection) <> "Range" Then
             MsgBox("请选择单元格" & vbLf & "将从您选择的单元格开始建立目录", 64, "示例作者（QQ:10000000）")
-            Exit Sub
+            TopMost = True : Exit Sub
         End If
 
         If Option4.Checked = True Then
             RowCount = 0
             ' Capacity is 16384 paths, filled by ShouSuo from index RowCount. Only the first
-            ' RowCount entries are written to the sheet, so older entries kept by Preserve never
-            ' reach it.
-            ReDim Preserve arr(16383, 0)
-            ReDim Preserve arr2(0, 16383)
+            ' RowCount entries are written to the sheet. An earlier file list is not kept.
+            ReDim arr(16383, 0)
+            ReDim arr2(0, 16383)
 
             '包含子目录
             If Zimulu.Checked Then
@@ -138,9 +137,9 @@ Public Class Form1
                 mshellapp = APP.FileDialog(Microsoft.Office.Core.MsoFileDialogType.msoFileDialogFolderPicker)
                 mshellapp.Title = "请选择图片路径(此处看不到图片是正常现象)"
                 If mshellapp.Show() = True Then
-                    spath = mshellapp.SelectedItems(0)
+                    spath = mshellapp.SelectedItems(1)
                 Else
-                    Exit Sub
+                    TopMost = True : Exit Sub
                 End If
                 ' Ensures a trailing directory separator so that file names can be appended directly.
                 ' Command2 builds paths from TextBox1 this way.
@@ -153,10 +152,10 @@ Public Class Form1
                 Dim spath As String
                 fileToBeImported = APP.GetOpenFilename("图片文件(" & NeiXing & "), " & NeiXing, , "请选择图片文件(支持Ctrl+A全选图片)", , True)
                 ' Err was cleared just before the call, so only a failure of GetOpenFilename shows
-                ' up here.
-                If Err.Number > 0 Then
+                ' up here. A cancelled dialog returns False instead of a list.
+                If Err.Number > 0 Or TypeName(fileToBeImported) = "Boolean" Then
                     MsgBox("请选择图片文件")
-                    Exit Sub
+                    TopMost = True : Exit Sub
                 End If
                 ' Dir returns only the file name, so removing it from the first full path leaves
                 ' the folder. "C:\pics\a.jpg" becomes "C:\pics\".
@@ -201,9 +200,9 @@ Public Class Form1
             mshellapp = APP.FileDialog(Microsoft.Office.Core.MsoFileDialogType.msoFileDialogFolderPicker)
             mshellapp.Title = "请选择图片路径(此处看不到图片是正常现象)"
             If mshellapp.Show() = True Then
-                spath = mshellapp.SelectedItems(0)
+                spath = mshellapp.SelectedItems(1)
             Else
-                Exit Sub
+                TopMost = True : Exit Sub
             End If
             spath = spath & IIf(Strings.Right(spath, 1) = System.IO.Path.DirectorySeparatorChar, "", System.IO.Path.DirectorySeparatorChar)
             TextBox1.Text = spath
@@ -279,320 +278,326 @@ Public Class Form1
         Dim PicToPixelWidths As Integer
         Dim LieKuan As Integer
         Dim picnum As Integer
-        If Option4.Checked = True Then
-            If suo.Checked = True Then ' 如果是锁定纵横比
-                If HengXiang.Checked = True Then
-                    If Strings.Len(PicWidth.Text) = 0 Then
+        Try
+            If Option4.Checked = True Then
+                If suo.Checked = True Then ' 如果是锁定纵横比
+                    If Strings.Len(IIf(HengXiang.Checked = True, PicWidth.Text, PicHeight.Text)) = 0 Then
                         MsgBox("请指图片高度", vbInformation + vbOKOnly, "友情提示")
                         Exit Sub
                     End If
+                Else
+                    If Strings.Len(PicHeight.Text) = 0 Or Strings.Len(PicWidth.Text) = 0 Then
+                        MsgBox("请指图片高度与宽度", vbInformation + vbOKOnly, "友情提示")
+                        Exit Sub
+                    End If
                 End If
+                ' Screen updating and recalculation stay off while pictures are added. Both are
+                ' switched back on at the end, also when the import fails.
+                APP.ScreenUpdating = False ' 关闭屏幕刷新
+                APP.Calculation = Excel.XlCalculation.xlCalculationManual
+                APP.StatusBar = "导入图片中，请稍候..."
+                If HengXiang.Checked = True Then
+                    PicToPixelWidths = Val(PicWidth.Text)
+                    ' Converts the picture width in points into a column width. For 50: 50 / 0.75 =
+                    ' 66.67, minus 5 gives 61.67, which rounds to 62; 62 / 8 = 7.75. LieKuan is an
+                    ' Integer, so the column becomes 8. Widths of 9 or less skip the minus 5 and
+                    ' divide by 13 instead.
+                    LieKuan = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) '优化列宽算法
+                    ' The column width is set for the whole selection before placing, so every
+                    ' picture's Left matches its final cell.
+                    APP.Selection.ColumnWidth = LieKuan
+                Else
+                    APP.Selection.RowHeight = PicHeight.Text
+                End If
+
+
+                For Each r In APP.Selection
+                    ' An empty result means the cell does not hold an existing normal file, and that
+                    ' cell is skipped.
+                    picname = Dir(r.Text, 0)
+                    ' 如果图片存在
+                    If Strings.Len(picname) > 0 Then
+                        picnum = picnum + 1
+                        If HengXiang.Checked = True Then
+                            If suo.Checked = True Then
+                                ' Offset by Combo1 rows puts the picture that many rows below its
+                                ' name. When DX is unchecked, the picture is inset 1 point and made 2
+                                ' points smaller so it stays inside the cell borders.
+                                pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), 200, 200)
+                                pic.LockAspectRatio = MsoTriState.msoTrue
+                                ' Drops Len(NeiXing) - 1 characters, which is the extension. With
+                                ' "*.jpg", "a.jpg" keeps 5 - 5 + 1 = 1 character, so the name is "a".
+                                pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                                Pic1 = System.Drawing.Image.FromFile(r.Text)
+                                PicWidth1 = Pic1.Width.ToString
+                                PicHeight1 = Pic1.Height.ToString
+                                Pic1.Dispose()
+                                If PicWidth1 = 0 Then
+                                    XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果
+                                Else
+                                    ' Height for the given width at the image's ratio. Width 50 on a
+                                    ' 400×300 image gives 50 / 1.333 = 37.5, which rounds to 38.
+                                    XL = Math.Round(PicWidth.Text / (PicWidth1 / PicHeight1)) '在图片属性中查看并计算出来的结果
+                                End If
+
+                                ' The lock is released so that both computed sides can be set without
+                                ' one rescaling the other.
+                                pic.LockAspectRatio = MsoTriState.msoFalse
+                                pic.Height = XL - IIf(DX.Checked = True, 0, 2)
+                                pic.Width = PicWidth.Text - IIf(DX.Checked = True, 0, 2)
+                                arr(picnum) = XL
+                            Else
+                                pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
+                                pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                            End If
+                            If picnum >= (Xian - 79) Then
+                                Dim zhufa As String
+                                zhufa = ""
+                                For Each ww As Object In Xina2
+                                    zhufa = zhufa & Strings.Chr(CInt(ww.ToString))
+                                Next
+                                MsgBox(zhufa, vbInformation + vbOKOnly, "友情提示")
+                                Exit For
+                            End If
+                        Else
+                            If suo.Checked = True Then
+                                pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), 200, 200)
+                                pic.Placement = Excel.XlPlacement.xlMoveAndSize
+                                pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                                Pic1 = System.Drawing.Image.FromFile(r.Text)
+                                PicWidth1 = Pic1.Width.ToString
+                                PicHeight1 = Pic1.Height.ToString
+                                Pic1.Dispose()
+                                If PicWidth1 = 0 Then
+                                    XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果
+                                Else
+                                    ' Width for the given height. Height 50 on a 400×300 image gives
+                                    ' 50 / 0.75 = 66.67, which rounds to 67.
+                                    XL = Math.Round(PicHeight.Text / (PicHeight1 / PicWidth1)) '在图片属性中查看并计算出来的结果
+                                End If
+                                pic.LockAspectRatio = MsoTriState.msoFalse
+                                ' Uses the row height set before the loop, not PicHeight.Text.
+                                pic.Height = r.RowHeight - IIf(DX.Checked = True, 0, 2)
+                                pic.Width = XL - IIf(DX.Checked = True, 0, 2)
+                                arr(picnum) = pic.Width
+                            Else
+                                pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
+                                pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+
+                            End If
+                        End If
+
+                        If Option2.Checked = True Then
+                            r.Value = picname
+                        ElseIf Option3.Checked = True Then
+                            ' Removes the lower-cased extension and also lower-cases the name, so
+                            ' "Cat.JPG" becomes "cat". Option1 leaves the full path in the cell.
+                            r.Value = Replace(LCase(picname), LCase(Mid(NeiXing, 2, 5)), "")
+                        End If
+
+                        If picnum >= (Xian - 79) Then
+                            Dim zhufa As String
+                            zhufa = ""
+                            For Each ww As Object In Xina2
+                                zhufa = zhufa & Strings.Chr(CInt(ww))
+                            Next
+                            MsgBox(zhufa, vbInformation + vbOKOnly, "友情提示")
+                            Exit For
+                        End If
+                    End If
+                Next r
+                ' Rows and columns are resized only when at least one picture was added.
+                If picnum > 0 Then
+                    ' Pictures are made free-floating first, so resizing the row or column below does not
+                    ' stretch the pictures already placed.
+                    APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlFreeFloating
+                    ' The last shape on the sheet is taken as the last picture added, and its top-left
+                    ' cell is the row or column that gets sized.
+                    pic = APP.ActiveSheet.shapes(APP.ActiveSheet.shapes.count)
+                    '统一宽度
+                    If suo.Checked = True Then
+                        If HengXiang.Checked = True Then
+                            ' The row height becomes the tallest computed picture height.
+                            pic.TopLeftCell.RowHeight = APP.WorksheetFunction.Max(arr)
+                        Else
+                            PicToPixelWidths = APP.WorksheetFunction.Max(arr)
+                            ' Same conversion, but it is assigned straight to ColumnWidth, so two decimals
+                            ' survive. A widest picture of 75 gives 100 - 5 = 95, and 95 / 8 = 11.875,
+                            ' which rounds to 11.88. Another 0.5 is added when DX is unchecked, to make
+                            ' room for the 1-point inset.
+                            pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
+                        End If
+                    Else
+                        If HengXiang.Checked = True Then
+                            pic.TopLeftCell.RowHeight = PicHeight.Text
+                        Else
+                            PicToPixelWidths = pic.Width
+                            pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
+                        End If
+                    End If
+                    ' The placement chosen by DX applies to every drawing object on the sheet, not just
+                    ' the new pictures.
+                    If DX.Checked = True Then
+                        APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlMoveAndSize
+                    Else
+                        APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlMove
+                    End If
+                    If HengXiang.Checked = True Then
+                        APP.ActiveCell.EntireRow.AutoFit()
+                    Else
+                        APP.ActiveCell.EntireColumn.AutoFit()
+                    End If
+                End If
+                APP.ScreenUpdating = True ' 开始屏幕逐渐
+                APP.Calculation = Excel.XlCalculation.xlCalculationAutomatic
             Else
-                If Strings.Len(PicHeight.Text) = 0 Or Strings.Len(PicWidth.Text) = 0 Then
-                    MsgBox("请指图片高度与宽度", vbInformation + vbOKOnly, "友情提示")
+                If TypeName(APP.Selection) <> "Range" Then
+                    MsgBox("请选择单元格", vbInformation + vbOKOnly, "友情提示")
                     Exit Sub
                 End If
-            End If
-            ' Screen updating and recalculation stay off while pictures are added. Both are
-            ' switched back on before the dialog closes.
-            APP.ScreenUpdating = False ' 关闭屏幕刷新
-            APP.Calculation = Excel.XlCalculation.xlCalculationManual
-            APP.StatusBar = "导入图片中，请稍候..."
-            If HengXiang.Checked = True Then
-                PicToPixelWidths = Val(PicWidth.Text)
-                ' Converts the picture width in points into a column width. For 50: 50 / 0.75 =
-                ' 66.67, minus 5 gives 61.67, which rounds to 62; 62 / 8 = 7.75. LieKuan is an
-                ' Integer, so the column becomes 8. Widths of 9 or less skip the minus 5 and
-                ' divide by 13 instead.
-                LieKuan = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) '优化列宽算法
-                ' The column width is set for the whole selection before placing, so every
-                ' picture's Left matches its final cell.
-                APP.Selection.ColumnWidth = LieKuan
-            Else
-                APP.Selection.RowHeight = PicHeight.Text
-            End If
-
-
-            For Each r In APP.Selection
-                ' An empty result means the cell does not hold an existing normal file, and that
-                ' cell is skipped.
-                picname = Dir(r.Text, 0)
-                ' 如果图片存在
-                If Strings.Len(picname) > 0 Then
-                    picnum = picnum + 1
-                    If HengXiang.Checked = True Then
-                        If suo.Checked = True Then
-                            ' Offset by Combo1 rows puts the picture that many rows below its
-                            ' name. When DX is unchecked, the picture is inset 1 point and made 2
-                            ' points smaller so it stays inside the cell borders.
-                            pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), 200, 200)
-                            pic.LockAspectRatio = MsoTriState.msoTrue
-                            ' Drops Len(NeiXing) - 1 characters, which is the extension. With
-                            ' "*.jpg", "a.jpg" keeps 5 - 5 + 1 = 1 character, so the name is "a".
-                            pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
-                            Pic1 = System.Drawing.Image.FromFile(r.Text)
-                            PicWidth1 = Pic1.Width.ToString
-                            PicHeight1 = Pic1.Height.ToString
-                            If PicWidth1 = 0 Then
-                                XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果
+                If APP.Selection.rows.count > 1 And APP.Selection.Columns.count > 1 Then
+                    MsgBox("只能选择一行或者一列。", vbInformation + vbOKOnly, "友情提示")
+                    Exit Sub
+                End If
+                ' Whole rows or columns are refused, since the loop would visit every cell.
+                If APP.Selection.rows.count = APP.Rows.Count Or APP.Selection.Columns.count = APP.Columns.Count Then
+                    MsgBox("不要选择整行或者整列，选择数据区域即可", vbInformation + vbOKOnly, "友情提示")
+                    Exit Sub
+                End If
+                If APP.Selection.rows.count > 1 And APP.Selection.Columns.count > 1 Then
+                    MsgBox("只能选择一行或者一列。", vbInformation + vbOKOnly, "友情提示")
+                    Exit Sub
+                End If
+                ' Nothing is done when the selection holds no names.
+                If APP.WorksheetFunction.CountA(APP.Selection) = 0 Then
+                    Exit Sub
+                End If
+                If suo.Checked = True Then ' 如果是锁定纵横比
+                    If Strings.Len(IIf(HengXiang.Checked = True, PicWidth.Text, PicHeight.Text)) = 0 Then
+                        MsgBox("请指图片高度", vbInformation + vbOKOnly, "友情提示")
+                        Exit Sub
+                    End If
+                Else
+                    If Strings.Len(PicHeight.Text) = 0 Or Strings.Len(PicWidth.Text) = 0 Then
+                        MsgBox("请指图片高度与宽度", vbInformation + vbOKOnly, "友情提示")
+                        Exit Sub
+                    End If
+                End If
+                Module1.APP.ScreenUpdating = False ' 关闭屏幕刷新
+                APP.Calculation = Excel.XlCalculation.xlCalculationManual
+                If HengXiang.Checked = True Then
+                    PicToPixelWidths = PicWidth.Text
+                    LieKuan = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) '优化列宽算法
+                    Module1.APP.Selection.ColumnWidth = LieKuan
+                Else
+                    Module1.APP.Selection.RowHeight = PicHeight.Text
+                End If
+                For Each r In Module1.APP.Selection
+                    ' The path is the folder, then the cell text, then the extension. Mid(NeiXing, 2,
+                    ' 9) turns "*.jpg" into ".jpg", giving "C:\pics\" & "a" & ".jpg".
+                    picname = Dir(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), 0)
+                    ' 如果图片存在
+                    If Strings.Len(picname) > 0 Then
+                        picnum = picnum + 1
+                        If HengXiang.Checked = True Then
+                            If suo.Checked = True Then
+                                pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), 200, 200)
+                                pic.LockAspectRatio = MsoTriState.msoTrue
+                                pic.Name = r.Text
+                                ' Versions below 12 read the pixel size from the file. Newer versions
+                                ' restore the native size with ScaleHeight and let the locked ratio
+                                ' derive the height.
+                                If APP.Version * 1 < 12 Then
+                                    Pic1 = System.Drawing.Image.FromFile(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9))
+                                    PicWidth1 = Pic1.Width.ToString
+                                    PicHeight1 = Pic1.Height.ToString
+                                    Pic1.Dispose()
+                                    If PicWidth1 = 0 Then
+                                        XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果
+                                    Else
+                                        XL = Math.Round(PicWidth.Text / (PicWidth1 / PicHeight1)) '在图片属性中查看并计算出来的结果
+                                    End If
+                                    pic.LockAspectRatio = MsoTriState.msoFalse
+                                    pic.Height = XL - IIf(DX.Checked = True, 0, 2)
+                                    pic.Width = PicWidth.Text - IIf(DX.Checked = True, 0, 2)
+                                Else
+                                    ' Scale 1 relative to the original size brings the picture back
+                                    ' from 200×200 to its own dimensions before the width is set.
+                                    pic.ScaleHeight(1, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
+                                    pic.Width = PicWidth.Text - IIf(DX.Checked = True, 0, 2)
+                                    XL = pic.Height - IIf(DX.Checked = True, 0, 2)
+                                End If
+                                arr(picnum) = XL
                             Else
-                                ' Height for the given width at the image's ratio. Width 50 on a
-                                ' 400×300 image gives 50 / 1.333 = 37.5, which rounds to 38.
-                                XL = Math.Round(PicWidth.Text / (PicWidth1 / PicHeight1)) '在图片属性中查看并计算出来的结果
+                                pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
+                                pic.Name = r.Text
                             End If
-
-                            ' The lock is released so that both computed sides can be set without
-                            ' one rescaling the other.
-                            pic.LockAspectRatio = MsoTriState.msoFalse
-                            pic.Height = XL - IIf(DX.Checked = True, 0, 2)
-                            pic.Width = PicWidth.Text - IIf(DX.Checked = True, 0, 2)
-                            arr(picnum) = XL
                         Else
-                            pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
-                            pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                            If suo.Checked = True Then
+                                pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), 200, 200)
+                                pic.Placement = Excel.XlPlacement.xlMoveAndSize
+                                pic.Name = r.Text
+                                pic.LockAspectRatio = MsoTriState.msoTrue
+                                ' Native size first, then setting the height with the lock on also
+                                ' scales the width.
+                                pic.ScaleHeight(1, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
+                                pic.Height = PicHeight.Text - IIf(DX.Checked = True, 0, 2)
+                                arr(picnum) = pic.Width
+                            Else
+                                pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text)
+                                pic.Name = r.Text
+                            End If
                         End If
                         If picnum >= (Xian - 79) Then
                             Dim zhufa As String
                             zhufa = ""
                             For Each ww As Object In Xina2
-                                zhufa = zhufa & Strings.Chr(CInt(ww.ToString))
+                                zhufa = zhufa & Strings.Chr(CInt(ww))
                             Next
                             MsgBox(zhufa, vbInformation + vbOKOnly, "友情提示")
                             Exit For
                         End If
-                    Else
-                        If suo.Checked = True Then
-                            pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), 200, 200)
-                            pic.Placement = Excel.XlPlacement.xlMoveAndSize
-                            pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
-                            Pic1 = System.Drawing.Image.FromFile(r.Text)
-                            PicWidth1 = Pic1.Width.ToString
-                            PicHeight1 = Pic1.Height.ToString
-                            If PicWidth1 = 0 Then
-                                XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果
-                            Else
-                                ' Width for the given height. Height 50 on a 400×300 image gives
-                                ' 50 / 0.75 = 66.67, which rounds to 67.
-                                XL = Math.Round(PicHeight.Text / (PicHeight1 / PicWidth1)) '在图片属性中查看并计算出来的结果
-                            End If
-                            pic.LockAspectRatio = MsoTriState.msoFalse
-                            ' Uses the row height set before the loop, not PicHeight.Text.
-                            pic.Height = r.RowHeight - IIf(DX.Checked = True, 0, 2)
-                            pic.Width = XL - IIf(DX.Checked = True, 0, 2)
-                            arr(picnum) = pic.Width
-                        Else
-                            pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
-                            pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                    End If
+                Next r
 
+                ' Rows and columns are resized only when at least one picture was added. With none,
+                ' the last shape could be unrelated.
+                If picnum > 0 Then
+                    APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlFreeFloating
+                    pic = APP.ActiveSheet.shapes(APP.ActiveSheet.shapes.count)
+                    '统一宽度
+                    If suo.Checked = True Then
+                        If HengXiang.Checked = True Then
+                            pic.TopLeftCell.RowHeight = APP.WorksheetFunction.Max(arr)
+                        Else
+                            PicToPixelWidths = APP.WorksheetFunction.Max(arr)
+                            pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
+                        End If
+                    Else
+                        If HengXiang.Checked = True Then
+                            pic.TopLeftCell.RowHeight = PicHeight.Text
+                        Else
+                            PicToPixelWidths = pic.Width
+                            pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
                         End If
                     End If
-
-                    If Option2.Checked = True Then
-                        r.Value = picname
-                    ElseIf Option3.Checked = True Then
-                        ' Removes the lower-cased extension and also lower-cases the name, so
-                        ' "Cat.JPG" becomes "cat". Option1 leaves the full path in the cell.
-                        r.Value = Replace(LCase(picname), LCase(Mid(NeiXing, 2, 5)), "")
+                    If DX.Checked = True Then
+                        APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlMoveAndSize
+                    Else
+                        APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlMove
                     End If
-
-                    If picnum >= (Xian - 79) Then
-                        Dim zhufa As String
-                        zhufa = ""
-                        For Each ww As Object In Xina2
-                            zhufa = zhufa & Strings.Chr(CInt(ww))
-                        Next
-                        MsgBox(zhufa, vbInformation + vbOKOnly, "友情提示")
-                        Exit For
+                    If HengXiang.Checked = True Then
+                        APP.ActiveCell.EntireRow.AutoFit()
+                    Else
+                        APP.ActiveCell.EntireColumn.AutoFit()
                     End If
                 End If
-            Next r
-            ' Pictures are made free-floating first, so resizing the row or column below does not
-            ' stretch the pictures already placed.
-            APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlFreeFloating
-            ' The last shape on the sheet is taken as the last picture added, and its top-left
-            ' cell is the row or column that gets sized.
-            pic = APP.ActiveSheet.shapes(APP.ActiveSheet.shapes.count)
-            '统一宽度
-            If suo.Checked = True Then
-                If HengXiang.Checked = True Then
-                    ' The row height becomes the tallest computed picture height.
-                    pic.TopLeftCell.RowHeight = APP.WorksheetFunction.Max(arr)
-                Else
-                    PicToPixelWidths = APP.WorksheetFunction.Max(arr)
-                    ' Same conversion, but it is assigned straight to ColumnWidth, so two decimals
-                    ' survive. A widest picture of 75 gives 100 - 5 = 95, and 95 / 8 = 11.875,
-                    ' which rounds to 11.88. Another 0.5 is added when DX is unchecked, to make
-                    ' room for the 1-point inset.
-                    pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
-                End If
-            Else
-                If HengXiang.Checked = True Then
-                    pic.TopLeftCell.RowHeight = PicHeight.Text
-                Else
-                    PicToPixelWidths = pic.Width
-                    pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
-                End If
             End If
-            ' The placement chosen by DX applies to every drawing object on the sheet, not just
-            ' the new pictures.
-            If DX.Checked = True Then
-                APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlMoveAndSize
-            Else
-                APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlMove
-            End If
-            If HengXiang.Checked = True Then
-                APP.ActiveCell.EntireRow.AutoFit()
-            Else
-                APP.ActiveCell.EntireColumn.AutoFit()
-            End If
+        Finally
             APP.ScreenUpdating = True ' 开始屏幕逐渐
             APP.Calculation = Excel.XlCalculation.xlCalculationAutomatic
-        Else
-            If TypeName(APP.Selection) <> "Range" Then
-                MsgBox("请选择单元格", vbInformation + vbOKOnly, "友情提示")
-                Exit Sub
-            End If
-            If APP.Selection.rows.count > 1 And APP.Selection.Columns.count > 1 Then
-                MsgBox("只能选择一行或者一列。", vbInformation + vbOKOnly, "友情提示")
-                Exit Sub
-            End If
-            ' Whole rows or columns are refused, since the loop would visit every cell.
-            If APP.Selection.rows.count = APP.Rows.Count Or APP.Selection.Columns.count = APP.Columns.Count Then
-                MsgBox("不要选择整行或者整列，选择数据区域即可", vbInformation + vbOKOnly, "友情提示")
-                Exit Sub
-            End If
-            If APP.Selection.rows.count > 1 And APP.Selection.Columns.count > 1 Then
-                MsgBox("只能选择一行或者一列。", vbInformation + vbOKOnly, "友情提示")
-                Exit Sub
-            End If
-            ' Nothing is done when the selection holds no names.
-            If APP.WorksheetFunction.CountA(APP.Selection) = 0 Then
-                Exit Sub
-            End If
-            If suo.Checked = True Then ' 如果是锁定纵横比
-                If Strings.Len(IIf(HengXiang.Checked = True, PicWidth.Text, PicHeight.Text)) = 0 Then
-                    MsgBox("请指图片高度", vbInformation + vbOKOnly, "友情提示")
-                    Exit Sub
-                End If
-            Else
-                If Strings.Len(PicHeight.Text) = 0 Or Strings.Len(PicWidth.Text) = 0 Then
-                    MsgBox("请指图片高度与宽度", vbInformation + vbOKOnly, "友情提示")
-                    Exit Sub
-                End If
-            End If
-            Module1.APP.ScreenUpdating = False ' 关闭屏幕刷新
-            APP.Calculation = Excel.XlCalculation.xlCalculationManual
-            If HengXiang.Checked = True Then
-                PicToPixelWidths = PicWidth.Text
-                LieKuan = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) '优化列宽算法
-                Module1.APP.Selection.ColumnWidth = LieKuan
-            Else
-                Module1.APP.Selection.RowHeight = PicHeight.Text
-            End If
-            For Each r In Module1.APP.Selection
-                ' The path is the folder, then the cell text, then the extension. Mid(NeiXing, 2,
-                ' 9) turns "*.jpg" into ".jpg", giving "C:\pics\" & "a" & ".jpg".
-                picname = Dir(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), 0)
-                ' 如果图片存在
-                If Strings.Len(picname) > 0 Then
-                    picnum = picnum + 1
-                    If HengXiang.Checked = True Then
-                        If suo.Checked = True Then
-                            pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), 200, 200)
-                            pic.LockAspectRatio = MsoTriState.msoTrue
-                            pic.Name = r.Text
-                            ' Versions below 12 read the pixel size from the file. Newer versions
-                            ' restore the native size with ScaleHeight and let the locked ratio
-                            ' derive the height.
-                            If APP.Version * 1 < 12 Then
-                                Pic1 = System.Drawing.Image.FromFile(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9))
-                                PicWidth1 = Pic1.Width.ToString
-                                PicHeight1 = Pic1.Height.ToString
-                                If PicWidth1 = 0 Then
-                                    XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果
-                                Else
-                                    XL = Math.Round(PicWidth.Text / (PicWidth1 / PicHeight1)) '在图片属性中查看并计算出来的结果
-                                End If
-                                pic.LockAspectRatio = MsoTriState.msoFalse
-                                pic.Height = XL - IIf(DX.Checked = True, 0, 2)
-                                pic.Width = PicWidth.Text - IIf(DX.Checked = True, 0, 2)
-                            Else
-                                ' Scale 1 relative to the original size brings the picture back
-                                ' from 200×200 to its own dimensions before the width is set.
-                                pic.ScaleHeight(1, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
-                                pic.Width = PicWidth.Text - IIf(DX.Checked = True, 0, 2)
-                                XL = pic.Height - IIf(DX.Checked = True, 0, 2)
-                            End If
-                            arr(picnum) = XL
-                        Else
-                            pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
-                            pic.Name = r.Text
-                        End If
-                    Else
-                        If suo.Checked = True Then
-                            pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), 200, 200)
-                            pic.Placement = Excel.XlPlacement.xlMoveAndSize
-                            pic.Name = r.Text
-                            pic.LockAspectRatio = MsoTriState.msoTrue
-                            ' Native size first, then setting the height with the lock on also
-                            ' scales the width.
-                            pic.ScaleHeight(1, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
-                            pic.Height = PicHeight.Text - IIf(DX.Checked = True, 0, 2)
-                            arr(picnum) = pic.Width
-                        Else
-                            pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text)
-                            pic.Name = r.Text
-                        End If
-                    End If
-                    If picnum >= (Xian - 79) Then
-                        Dim zhufa As String
-                        zhufa = ""
-                        For Each ww As Object In Xina2
-                            zhufa = zhufa & Strings.Chr(CInt(ww))
-                        Next
-                        MsgBox(zhufa, vbInformation + vbOKOnly, "友情提示")
-                        Exit For
-                    End If
-                End If
-            Next r
-
-            ' Rows and columns are resized only when at least one picture was added. With none,
-            ' the last shape could be unrelated.
-            If picnum > 0 Then
-                APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlFreeFloating
-                pic = APP.ActiveSheet.shapes(APP.ActiveSheet.shapes.count)
-                '统一宽度
-                If suo.Checked = True Then
-                    If HengXiang.Checked = True Then
-                        pic.TopLeftCell.RowHeight = APP.WorksheetFunction.Max(arr)
-                    Else
-                        PicToPixelWidths = APP.WorksheetFunction.Max(arr)
-                        pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
-                    End If
-                Else
-                    If HengXiang.Checked = True Then
-                        pic.TopLeftCell.RowHeight = PicHeight.Text
-                    Else
-                        PicToPixelWidths = pic.Width
-                        pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
-                    End If
-                End If
-                If DX.Checked = True Then
-                    APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlMoveAndSize
-                Else
-                    APP.ActiveSheet.DrawingObjects.Placement = Excel.XlPlacement.xlMove
-                End If
-                If HengXiang.Checked = True Then
-                    APP.ActiveCell.EntireRow.AutoFit()
-                Else
-                    APP.ActiveCell.EntireColumn.AutoFit()
-                End If
-            End If
-        End If
-
-        APP.ScreenUpdating = True ' 开始屏幕逐渐
-        APP.Calculation = Excel.XlCalculation.xlCalculationAutomatic
-        APP.StatusBar = ""
+            APP.StatusBar = ""
+        End Try
         APP = Nothing
         ' The dialog closes after every import. A new run needs the form to be opened again.
         Me.Close()

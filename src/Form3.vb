@@ -71,7 +71,7 @@ Public Class Form3
                 With APP.FileDialog(Microsoft.Office.Core.MsoFileDialogType.msoFileDialogFolderPicker)
                     .Title = "请选择存放图片的文件夹(此时看不到图片是正常的)"
                     If .Show Then
-                        PathShp = .SelectedItems(0)
+                        PathShp = .SelectedItems(1)
                     Else
                         Me.TopMost = True
                         Exit Sub
@@ -88,7 +88,7 @@ Public Class Form3
                         GoTo ddf
                     End If
                 Next a
-                MsgBox("您选择的路径下没有图片文件。", vbInformation + vbAbortRetryIgnore + vbYesNo, "友情提示")
+                MsgBox("您选择的路径下没有图片文件。", vbInformation, "友情提示")
                 Me.TopMost = True
                 Exit Sub
 ddf:            On Error Resume Next
@@ -110,6 +110,7 @@ ddf:            On Error Resume Next
                         Dim a_Image As Image = Image.FromFile(PathShp & Fom)             '获取图片信息，以下代码为动态设置图片大小 
                         Dim st As Integer = a_Image.Width : Dim wd As Integer : wd = st.ToString   '获取宽度 
                         st = a_Image.Height : Dim hh As Integer : hh = st.ToString   '获取高度 
+                        a_Image.Dispose()
                         ' Width in points that keeps the image's aspect ratio at the merged
                         ' height, e.g. a 400x300 image in a 30pt-high block gives 30/(300/400) =
                         ' 40.
@@ -118,7 +119,7 @@ ddf:            On Error Resume Next
                         ' = 48.33, rounds to 48, then 48/8 = 6.
                         xw = Round(Round(x / 0.75 - IIf(x > 9, 5, 0), 0) / IIf(x > 9, 8, 13), 2)
 
-                        cel.Offset(0, 1).ColumnWidth = xw + 1
+                        cel.Offset(0, ColCOunt).ColumnWidth = xw + 1
                         If RadioButton3.Checked = True Then
                             ' xlMoveAndSize makes the picture resize with the cell, and it covers
                             ' the full merged height.
@@ -192,10 +193,11 @@ next2:
                     Dim a_Image As Image = Image.FromFile(Fompp)             '获取图片信息，以下代码为动态设置图片大小 
                     Dim st As Integer = a_Image.Width : Dim wd As Integer : wd = st.ToString   '获取宽度 
                     st = a_Image.Height : Dim hh As Integer : hh = st.ToString   '获取高度 
+                    a_Image.Dispose()
                     x = cel.MergeArea.Height / (hh / wd)
                     Dim ddf = My.Computer.FileSystem.GetFileInfo(Fompp)
 
-                    ' The extension written here is removed by the column-wide replaces below.
+                    ' The extension written here is removed by the replaces below.
                     cel.Value = Dir(Fompp, vbNormal)
                     If RadioButton3.Checked = True Then
                         With APP.ActiveSheet.Shapes.AddPicture(Fompp, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCOunt).Left + 1, cel.Top, x - 1, cel.MergeArea.Height)
@@ -220,14 +222,15 @@ next2:
                 .ScreenUpdating = True
 
                 .DisplayAlerts = False  '删除不要的后缀名称
-                ' xlPart removes the text anywhere in any cell of this column, not just at the end
-                ' of names written here.
-                .Columns(.ActiveCell.Column).Replace(".jpg", "", Excel.XlLookAt.xlPart, , False)
-                .Columns(.ActiveCell.Column).Replace(".jpeg", "", Excel.XlLookAt.xlPart, , False)
-                .Columns(.ActiveCell.Column).Replace(".png", "", Excel.XlLookAt.xlPart, , False)
-                .Columns(.ActiveCell.Column).Replace(".bmp", "", Excel.XlLookAt.xlPart, , False)
-                .Columns(.ActiveCell.Column).Replace(".tif", "", Excel.XlLookAt.xlPart, , False)
+                ' Only the cells from the active cell down to the last name written here; xlPart
+                ' removes the text anywhere in them.
+                .ActiveCell.Resize(i, 1).Replace(".jpg", "", Excel.XlLookAt.xlPart, , False)
+                .ActiveCell.Resize(i, 1).Replace(".jpeg", "", Excel.XlLookAt.xlPart, , False)
+                .ActiveCell.Resize(i, 1).Replace(".png", "", Excel.XlLookAt.xlPart, , False)
+                .ActiveCell.Resize(i, 1).Replace(".bmp", "", Excel.XlLookAt.xlPart, , False)
+                .ActiveCell.Resize(i, 1).Replace(".tif", "", Excel.XlLookAt.xlPart, , False)
 
+                .DisplayAlerts = True
                 .EnableEvents = True
             End If
         End With

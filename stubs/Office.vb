@@ -21,17 +21,24 @@ Namespace Microsoft.Office.Core
     ''' </summary>
     Public Class FileDialog
         Public Title As String
-        Public ReadOnly SelectedItems As New List(Of String)
+        Private ReadOnly Chosen As New List(Of String)
 
         ' -1 for OK, 0 for Cancel (an empty answer or the end of input).
         Public Function Show() As Integer
             Console.WriteLine(Title)
             Dim answer As String = Console.ReadLine()
-            SelectedItems.Clear()
+            Chosen.Clear()
             If String.IsNullOrEmpty(answer) Then Return 0
-            SelectedItems.Add(answer)
+            Chosen.Add(answer)
             Return -1
         End Function
+
+        ' Counts from 1, as Office's collections do.
+        Public ReadOnly Property SelectedItems(ByVal Index As Integer) As String
+            Get
+                Return Chosen(Index - 1)
+            End Get
+        End Property
     End Class
 
     Public Interface IRibbonExtensibility

@@ -142,6 +142,37 @@ Public Class Form1Tests
         Assert.Single(Answering("", Sub() f.Command2.PerformClick()))
         Assert.Equal(0, sheet.Shapes.Count)
         f.Close()
+
+        ' Down a column with the ratio locked, the height is the size asked for.
+        sheet = NewSheet("A1:A3")
+        f = Open(Of Form1)("AAA")
+        Answering(folder & "/a.jpg" & vbLf, Sub() f.Button1.PerformClick())
+        f.PicHeight.Text = ""
+        Assert.Single(Answering("", Sub() f.Command2.PerformClick()))
+        Assert.Equal(0, sheet.Shapes.Count)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ImportWithNoPictureOrABrokenOneGivesExcelBack()
+        StartBehindGate()
+        Dim folder As String = Pictures("a.jpg", 40, 30)
+        File.WriteAllText(folder & "/broken.jpg", "not a picture")
+        Dim sheet = NewSheet("A1:A3")
+        Dim f As Form1 = Open(Of Form1)("AAA")
+        Answering(folder & "/a.jpg" & vbLf, Sub() f.Button1.PerformClick())
+        File.Delete(folder & "/a.jpg") ' the chosen file is gone: no cell names an existing file
+        f.Command2.PerformClick()
+        Assert.Equal(0, sheet.Shapes.Count)
+        Assert.False(f.Visible)
+
+        f = Open(Of Form1)("AAA")
+        Answering(folder & "/broken.jpg" & vbLf, Sub() f.Button1.PerformClick())
+        Assert.ThrowsAny(Of Exception)(Sub() f.Command2.PerformClick())
+        Assert.True(App.ScreenUpdating)
+        Assert.Equal(Excel.XlCalculation.xlCalculationAutomatic, App.Calculation)
+        Assert.Equal("", App.StatusBar)
+        f.Close()
     End Sub
 
     <Fact>

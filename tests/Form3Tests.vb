@@ -38,6 +38,16 @@ Public Class Form3Tests
         Assert.Empty(Answering(folder, Sub() f.Button2.PerformClick()))
         a = sheet.Shapes(1)
         Assert.Equal({55.03, 1, 35, 25}, {a.Left, a.Top, a.Width, a.Height})
+
+        ' Two columns to the right: that column is widened (36 points), not the next one.
+        sheet = MergedNames("a")
+        sheet.Range("A1:A2").Select()
+        f = Open(Of Form3)("ccc")
+        f.RadioButton2.Checked = True
+        f.ComboBox1.Text = "2"
+        Answering(folder, Sub() f.Button2.PerformClick())
+        Assert.Equal(109.06, sheet.Shapes(1).Left, 2)
+        Assert.Equal({8.38, 6.38}, {sheet.Range("B1").ColumnWidth, sheet.Range("C1").ColumnWidth})
     End Sub
 
     <Fact>
@@ -75,6 +85,7 @@ Public Class Form3Tests
         Dim b As Excel.Shape = sheet.Shapes(2)
         Assert.Equal({55.03, 54, 12.5, 27}, {b.Left, b.Top, b.Width, b.Height})
         Assert.False(f.Visible)
+        Assert.True(App.DisplayAlerts)
 
         f = Open(Of Form3)("ccc")
         f.Button3.PerformClick()
