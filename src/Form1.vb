@@ -1,10 +1,5 @@
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Core
-Imports System.Runtime.InteropServices
-Imports System.Management
-Imports System.Security
-Imports Microsoft.Win32
-Imports System.IO
 
 Public Class Form1
     ' 临时数组存放图片名称

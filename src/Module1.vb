@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Imaging
 
 
 Module Module1
