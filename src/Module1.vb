@@ -70,24 +70,24 @@ Module Module1
     ''' <summary>
     ''' Each call opens a new non-modal window.
     ''' </summary>
-    Sub AAA()
+    Sub ShowForm1()
         Dim Form1 As New Form1
         Form1.Show()
     End Sub
-    Sub bbb()
+    Sub ShowForm2()
         Dim Form2 As New Form2
         Form2.Show()
     End Sub
 
-    Sub ccc()
+    Sub ShowForm3()
         Dim Form3 As New Form3
         Form3.Show()
     End Sub
-    Sub ddd()
+    Sub ShowForm4()
         Dim Form4 As New Form4
         Form4.Show()
     End Sub
-    Sub eee()
+    Sub ShowForm5()
         Dim Form5 As New Form5
         Form5.Show()
     End Sub

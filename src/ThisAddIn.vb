@@ -27,11 +27,11 @@ Public Class ThisAddIn
 
     Public Sub OnAction(ByVal control As IRibbonControl)
         Select Case control.Id
-            Case "AAA" : AAA()
-            Case "bbb" : bbb()
-            Case "ccc" : ccc()
-            Case "ddd" : ddd()
-            Case "eee" : eee()
+            Case "AAA" : ShowForm1()
+            Case "bbb" : ShowForm2()
+            Case "ccc" : ShowForm3()
+            Case "ddd" : ShowForm4()
+            Case "eee" : ShowForm5()
         End Select
     End Sub
 End Class
