@@ -3,17 +3,17 @@ Imports Excel = Microsoft.Office.Interop.Excel
 Public Class Form3
     Private PathShp As String
     Private hou As String
-    Private ColCOunt As Byte
+    Private ColCount As Byte
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Me.Close()
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
-        ColCOunt = ComboBox1.Text
+        ColCount = ComboBox1.Text
     End Sub
 
     Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Selecting item "1" raises SelectedIndexChanged, so ColCOunt starts at 1.
+        ' Selecting item "1" raises SelectedIndexChanged, so ColCount starts at 1.
         ComboBox1.Text = 1
     End Sub
 
@@ -85,13 +85,13 @@ Public Class Form3
                 For Each a In {"*.jpg", "*.png", "*.gif", "*.bmp", "*.tif"}
                     If Len(Dir(PathShp & a)) > 0 Then
                         hou = a
-                        GoTo ddf
+                        GoTo found
                     End If
                 Next a
                 MsgBox("您选择的路径下没有图片文件。", vbInformation, "友情提示")
                 Me.TopMost = True
                 Exit Sub
-ddf:            On Error Resume Next
+found:          On Error Resume Next
                 ' Turned back on after the loop.
                 .ScreenUpdating = False
                 .EnableEvents = False
@@ -119,18 +119,18 @@ ddf:            On Error Resume Next
                         ' = 48.33, rounds to 48, then 48/8 = 6.
                         xw = Round(Round(x / 0.75 - IIf(x > 9, 5, 0), 0) / IIf(x > 9, 8, 13), 2)
 
-                        cel.Offset(0, ColCOunt).ColumnWidth = xw + 1
+                        cel.Offset(0, ColCount).ColumnWidth = xw + 1
                         If RadioButton3.Checked = True Then
                             ' xlMoveAndSize makes the picture resize with the cell, and it covers
                             ' the full merged height.
-                            With APP.ActiveSheet.Shapes.AddPicture(PathShp & Fom, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCOunt).Left + 1, cel.Top, x - 1, cel.MergeArea.Height)
+                            With APP.ActiveSheet.Shapes.AddPicture(PathShp & Fom, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCount).Left + 1, cel.Top, x - 1, cel.MergeArea.Height)
                                 .Placement = Excel.XlPlacement.xlMoveAndSize
                                 .Name = cel.Value
                             End With
                         Else
                             ' The 1pt top inset and 2pt shorter height keep the cell borders
                             ' visible.
-                            shp = APP.ActiveSheet.Shapes.AddPicture(PathShp & Fom, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCOunt).Left + 1, cel.Top + 1, x - 1, cel.MergeArea.Height - 2)
+                            shp = APP.ActiveSheet.Shapes.AddPicture(PathShp & Fom, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCount).Left + 1, cel.Top + 1, x - 1, cel.MergeArea.Height - 2)
                             shp.Name = cel.Value
                         End If
                     End If
@@ -195,18 +195,18 @@ next2:
                     st = a_Image.Height : Dim hh As Integer : hh = st.ToString   '获取高度 
                     a_Image.Dispose()
                     x = cel.MergeArea.Height / (hh / wd)
-                    Dim ddf = My.Computer.FileSystem.GetFileInfo(Fompp)
+                    Dim picFile = My.Computer.FileSystem.GetFileInfo(Fompp)
 
                     ' The extension written here is removed by the replaces below.
                     cel.Value = Dir(Fompp, vbNormal)
                     If RadioButton3.Checked = True Then
-                        With APP.ActiveSheet.Shapes.AddPicture(Fompp, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCOunt).Left + 1, cel.Top, x - 1, cel.MergeArea.Height)
+                        With APP.ActiveSheet.Shapes.AddPicture(Fompp, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCount).Left + 1, cel.Top, x - 1, cel.MergeArea.Height)
                             .Placement = Excel.XlPlacement.xlMoveAndSize
-                            .name = Replace(ddf.Name, ddf.Extension, "")
+                            .name = Replace(picFile.Name, picFile.Extension, "")
                         End With
                     Else
-                        shp = APP.ActiveSheet.Shapes.AddPicture(Fompp, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCOunt).Left + 1, cel.Top + 1, x - 1, cel.MergeArea.Height - 2)
-                        shp.Name = Replace(ddf.Name, ddf.Extension, "")
+                        shp = APP.ActiveSheet.Shapes.AddPicture(Fompp, Microsoft.Office.Core.MsoTriState.msoTrue, Microsoft.Office.Core.MsoTriState.msoCTrue, cel.Offset(0, ColCount).Left + 1, cel.Top + 1, x - 1, cel.MergeArea.Height - 2)
+                        shp.Name = Replace(picFile.Name, picFile.Extension, "")
                     End If
                     If ii >= Xian - 79 Then '导入图片达到一定数量就发出提示
                         s1 = ""
