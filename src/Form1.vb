@@ -324,8 +324,8 @@ Public Class Form1
                                 ' "*.jpg", "a.jpg" keeps 5 - 5 + 1 = 1 character, so the name is "a".
                                 pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
                                 Pic1 = System.Drawing.Image.FromFile(r.Text)
-                                PicWidth1 = Pic1.Width.ToString
-                                PicHeight1 = Pic1.Height.ToString
+                                PicWidth1 = Pic1.Width
+                                PicHeight1 = Pic1.Height
                                 Pic1.Dispose()
                                 If PicWidth1 = 0 Then
                                     XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果
@@ -360,8 +360,8 @@ Public Class Form1
                                 pic.Placement = Excel.XlPlacement.xlMoveAndSize
                                 pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
                                 Pic1 = System.Drawing.Image.FromFile(r.Text)
-                                PicWidth1 = Pic1.Width.ToString
-                                PicHeight1 = Pic1.Height.ToString
+                                PicWidth1 = Pic1.Width
+                                PicHeight1 = Pic1.Height
                                 Pic1.Dispose()
                                 If PicWidth1 = 0 Then
                                     XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果
@@ -502,10 +502,10 @@ Public Class Form1
                                 ' Versions below 12 read the pixel size from the file. Newer versions
                                 ' restore the native size with ScaleHeight and let the locked ratio
                                 ' derive the height.
-                                If APP.Version * 1 < 12 Then
+                                If APP.Version < 12 Then
                                     Pic1 = System.Drawing.Image.FromFile(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9))
-                                    PicWidth1 = Pic1.Width.ToString
-                                    PicHeight1 = Pic1.Height.ToString
+                                    PicWidth1 = Pic1.Width
+                                    PicHeight1 = Pic1.Height
                                     Pic1.Dispose()
                                     If PicWidth1 = 0 Then
                                         XL = Math.Round(PicHeight.Text * 1) '在图片属性中查看并计算出来的结果

@@ -108,8 +108,8 @@ found:          On Error Resume Next
 
 
                         Dim a_Image As Image = Image.FromFile(PathShp & Fom)             '获取图片信息，以下代码为动态设置图片大小 
-                        Dim st As Integer = a_Image.Width : Dim wd As Integer : wd = st.ToString   '获取宽度 
-                        st = a_Image.Height : Dim hh As Integer : hh = st.ToString   '获取高度 
+                        Dim st As Integer = a_Image.Width : Dim wd As Integer : wd = st   '获取宽度 
+                        st = a_Image.Height : Dim hh As Integer : hh = st   '获取高度 
                         a_Image.Dispose()
                         ' Width in points that keeps the image's aspect ratio at the merged
                         ' height, e.g. a 400x300 image in a 30pt-high block gives 30/(300/400) =
@@ -191,8 +191,8 @@ next2:
                     i += 1
 
                     Dim a_Image As Image = Image.FromFile(Fompp)             '获取图片信息，以下代码为动态设置图片大小 
-                    Dim st As Integer = a_Image.Width : Dim wd As Integer : wd = st.ToString   '获取宽度 
-                    st = a_Image.Height : Dim hh As Integer : hh = st.ToString   '获取高度 
+                    Dim st As Integer = a_Image.Width : Dim wd As Integer : wd = st   '获取宽度 
+                    st = a_Image.Height : Dim hh As Integer : hh = st   '获取高度 
                     a_Image.Dispose()
                     x = cel.MergeArea.Height / (hh / wd)
                     Dim picFile = My.Computer.FileSystem.GetFileInfo(Fompp)
