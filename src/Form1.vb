@@ -63,7 +63,7 @@ Public Class Form1
         If Option4.Checked = True And HengXiang.Checked = True Then
             ' The limit is the number of columns to the right of the active cell. With 16384
             ' columns and the active cell in column 3, that is 16381 pictures.
-            MsgBox("请注意：横向排列时最多能摆放" & APP.Columns.Count - APP.ActiveCell.Column & "张图片。" & vbLf & "超过此数量时请用纵向排列。", 64, "友情提示")
+            MsgBox("请注意：横向排列时最多能摆放" & APP.Columns.Count - APP.ActiveCell.Column & "张图片。" & vbLf & "超过此数量时请用纵向排列。", vbInformation, "友情提示")
         End If
         If suo.Checked = True Then
             PicHeight.Enabled = False
@@ -107,12 +107,12 @@ Public Class Form1
         TopMost = False '取消总在最前
 
         If APP.ActiveSheet.ProtectContents = True Then
-            MsgBox("工作表已保护,本程序拒绝执行！", 64, "示例作者（QQ:10000000）")
+            MsgBox("工作表已保护,本程序拒绝执行！", vbInformation, "示例作者（QQ:10000000）")
             TopMost = True : Exit Sub
         End If
 
         If TypeName(APP.Selection) <> "Range" Then
-            MsgBox("请选择单元格" & vbLf & "将从您选择的单元格开始建立目录", 64, "示例作者（QQ:10000000）")
+            MsgBox("请选择单元格" & vbLf & "将从您选择的单元格开始建立目录", vbInformation, "示例作者（QQ:10000000）")
             TopMost = True : Exit Sub
         End If
 
@@ -309,7 +309,7 @@ Public Class Form1
                 For Each r In APP.Selection
                     ' An empty result means the cell does not hold an existing normal file, and that
                     ' cell is skipped.
-                    picname = Dir(r.Text, 0)
+                    picname = Dir(r.Text, vbNormal)
                     ' 如果图片存在
                     If Strings.Len(picname) > 0 Then
                         picnum = picnum + 1
@@ -322,7 +322,7 @@ Public Class Form1
                                 pic.LockAspectRatio = MsoTriState.msoTrue
                                 ' Drops Len(NeiXing) - 1 characters, which is the extension. With
                                 ' "*.jpg", "a.jpg" keeps 5 - 5 + 1 = 1 character, so the name is "a".
-                                pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                                pic.Name = Strings.Left(Dir(r.Text, vbNormal), Strings.Len(Dir(r.Text, vbNormal)) - Strings.Len(NeiXing) + 1)
                                 Pic1 = System.Drawing.Image.FromFile(r.Text)
                                 PicWidth1 = Pic1.Width
                                 PicHeight1 = Pic1.Height
@@ -343,7 +343,7 @@ Public Class Form1
                                 arr(picnum) = XL
                             Else
                                 pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
-                                pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                                pic.Name = Strings.Left(Dir(r.Text, vbNormal), Strings.Len(Dir(r.Text, vbNormal)) - Strings.Len(NeiXing) + 1)
                             End If
                             If picnum >= (Xian - 79) Then
                                 Dim zhufa As String
@@ -358,7 +358,7 @@ Public Class Form1
                             If suo.Checked = True Then
                                 pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), 200, 200)
                                 pic.Placement = Excel.XlPlacement.xlMoveAndSize
-                                pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                                pic.Name = Strings.Left(Dir(r.Text, vbNormal), Strings.Len(Dir(r.Text, vbNormal)) - Strings.Len(NeiXing) + 1)
                                 Pic1 = System.Drawing.Image.FromFile(r.Text)
                                 PicWidth1 = Pic1.Width
                                 PicHeight1 = Pic1.Height
@@ -377,7 +377,7 @@ Public Class Form1
                                 arr(picnum) = pic.Width
                             Else
                                 pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
-                                pic.Name = Strings.Left(Dir(r.Text, 0), Strings.Len(Dir(r.Text, 0)) - Strings.Len(NeiXing) + 1)
+                                pic.Name = Strings.Left(Dir(r.Text, vbNormal), Strings.Len(Dir(r.Text, vbNormal)) - Strings.Len(NeiXing) + 1)
 
                             End If
                         End If
@@ -490,7 +490,7 @@ Public Class Form1
                 For Each r In Module1.APP.Selection
                     ' The path is the folder, then the cell text, then the extension. Mid(NeiXing, 2,
                     ' 9) turns "*.jpg" into ".jpg", giving "C:\pics\" & "a" & ".jpg".
-                    picname = Dir(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), 0)
+                    picname = Dir(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), vbNormal)
                     ' 如果图片存在
                     If Strings.Len(picname) > 0 Then
                         picnum = picnum + 1
