@@ -127,12 +127,12 @@ Public Class Form1
             If Zimulu.Checked Then
 
                 '警惕错误
-                Dim mshellapp As Microsoft.Office.Core.FileDialog
+                Dim folderPicker As Microsoft.Office.Core.FileDialog
                 Dim spath As String
-                mshellapp = APP.FileDialog(Microsoft.Office.Core.MsoFileDialogType.msoFileDialogFolderPicker)
-                mshellapp.Title = "请选择图片路径(此处看不到图片是正常现象)"
-                If mshellapp.Show() = True Then
-                    spath = mshellapp.SelectedItems(1)
+                folderPicker = APP.FileDialog(Microsoft.Office.Core.MsoFileDialogType.msoFileDialogFolderPicker)
+                folderPicker.Title = "请选择图片路径(此处看不到图片是正常现象)"
+                If folderPicker.Show() = True Then
+                    spath = folderPicker.SelectedItems(1)
                 Else
                     TopMost = True : Exit Sub
                 End If
@@ -190,12 +190,12 @@ Public Class Form1
                 Command3.Enabled = False
             End If
         Else
-            Dim mshellapp As Microsoft.Office.Core.FileDialog
+            Dim folderPicker As Microsoft.Office.Core.FileDialog
             Dim spath As String
-            mshellapp = APP.FileDialog(Microsoft.Office.Core.MsoFileDialogType.msoFileDialogFolderPicker)
-            mshellapp.Title = "请选择图片路径(此处看不到图片是正常现象)"
-            If mshellapp.Show() = True Then
-                spath = mshellapp.SelectedItems(1)
+            folderPicker = APP.FileDialog(Microsoft.Office.Core.MsoFileDialogType.msoFileDialogFolderPicker)
+            folderPicker.Title = "请选择图片路径(此处看不到图片是正常现象)"
+            If folderPicker.Show() = True Then
+                spath = folderPicker.SelectedItems(1)
             Else
                 TopMost = True : Exit Sub
             End If
