@@ -261,10 +261,9 @@ Public Class Form1
 
         Dim APP As Excel.Application, r As Excel.Range
         APP = Module1.APP
-        ' Local arr hides the class field. It holds each picture's computed height (horizontal) or
-        ' width (vertical) at index picnum, starting at 1. Its Max sets the final row or column
-        ' size.
-        Dim pic As Excel.Shape, arr(10000)
+        ' picsizes holds each picture's computed height (horizontal) or width (vertical) at index
+        ' picnum, starting at 1. Its Max sets the final row or column size.
+        Dim pic As Excel.Shape, picsizes(10000)
         Dim Pic1 As System.Drawing.Image
         Dim picname As String
         Dim PicHeight1 As Integer '图片的高度
@@ -340,7 +339,7 @@ Public Class Form1
                                 pic.LockAspectRatio = MsoTriState.msoFalse
                                 pic.Height = XL - IIf(DX.Checked = True, 0, 2)
                                 pic.Width = PicWidth.Text - IIf(DX.Checked = True, 0, 2)
-                                arr(picnum) = XL
+                                picsizes(picnum) = XL
                             Else
                                 pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
                                 pic.Name = Strings.Left(Dir(r.Text, vbNormal), Strings.Len(Dir(r.Text, vbNormal)) - Strings.Len(NeiXing) + 1)
@@ -374,7 +373,7 @@ Public Class Form1
                                 ' Uses the row height set before the loop, not PicHeight.Text.
                                 pic.Height = r.RowHeight - IIf(DX.Checked = True, 0, 2)
                                 pic.Width = XL - IIf(DX.Checked = True, 0, 2)
-                                arr(picnum) = pic.Width
+                                picsizes(picnum) = pic.Width
                             Else
                                 pic = APP.ActiveSheet.Shapes.AddPicture(r.Text, MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
                                 pic.Name = Strings.Left(Dir(r.Text, vbNormal), Strings.Len(Dir(r.Text, vbNormal)) - Strings.Len(NeiXing) + 1)
@@ -413,9 +412,9 @@ Public Class Form1
                     If suo.Checked = True Then
                         If HengXiang.Checked = True Then
                             ' The row height becomes the tallest computed picture height.
-                            pic.TopLeftCell.RowHeight = APP.WorksheetFunction.Max(arr)
+                            pic.TopLeftCell.RowHeight = APP.WorksheetFunction.Max(picsizes)
                         Else
-                            PicToPixelWidths = APP.WorksheetFunction.Max(arr)
+                            PicToPixelWidths = APP.WorksheetFunction.Max(picsizes)
                             ' Same conversion, but it is assigned straight to ColumnWidth, so two decimals
                             ' survive. A widest picture of 75 gives 100 - 5 = 95, and 95 / 8 = 11.875,
                             ' which rounds to 11.88. Another 0.5 is added when DX is unchecked, to make
@@ -478,16 +477,16 @@ Public Class Form1
                         Exit Sub
                     End If
                 End If
-                Module1.APP.ScreenUpdating = False ' 关闭屏幕刷新
+                APP.ScreenUpdating = False ' 关闭屏幕刷新
                 APP.Calculation = Excel.XlCalculation.xlCalculationManual
                 If HengXiang.Checked = True Then
                     PicToPixelWidths = PicWidth.Text
                     LieKuan = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) '优化列宽算法
-                    Module1.APP.Selection.ColumnWidth = LieKuan
+                    APP.Selection.ColumnWidth = LieKuan
                 Else
-                    Module1.APP.Selection.RowHeight = PicHeight.Text
+                    APP.Selection.RowHeight = PicHeight.Text
                 End If
-                For Each r In Module1.APP.Selection
+                For Each r In APP.Selection
                     ' The path is the folder, then the cell text, then the extension. Mid(NeiXing, 2,
                     ' 9) turns "*.jpg" into ".jpg", giving "C:\pics\" & "a" & ".jpg".
                     picname = Dir(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), vbNormal)
@@ -522,7 +521,7 @@ Public Class Form1
                                     pic.Width = PicWidth.Text - IIf(DX.Checked = True, 0, 2)
                                     XL = pic.Height - IIf(DX.Checked = True, 0, 2)
                                 End If
-                                arr(picnum) = XL
+                                picsizes(picnum) = XL
                             Else
                                 pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Left + IIf(DX.Checked = True, 0, 1), r.Offset(Combo1.Text, 0).Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text - IIf(DX.Checked = True, 0, 2))
                                 pic.Name = r.Text
@@ -537,7 +536,7 @@ Public Class Form1
                                 ' scales the width.
                                 pic.ScaleHeight(1, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
                                 pic.Height = PicHeight.Text - IIf(DX.Checked = True, 0, 2)
-                                arr(picnum) = pic.Width
+                                picsizes(picnum) = pic.Width
                             Else
                                 pic = APP.ActiveSheet.Shapes.AddPicture(TextBox1.Text & r.Text & Strings.Mid(NeiXing, 2, 9), MsoTriState.msoFalse, MsoTriState.msoTrue, r.Offset(0, Combo1.Text).Left + IIf(DX.Checked = True, 0, 1), r.Top + IIf(DX.Checked = True, 0, 1), PicWidth.Text - IIf(DX.Checked = True, 0, 2), PicHeight.Text)
                                 pic.Name = r.Text
@@ -563,9 +562,9 @@ Public Class Form1
                     '统一宽度
                     If suo.Checked = True Then
                         If HengXiang.Checked = True Then
-                            pic.TopLeftCell.RowHeight = APP.WorksheetFunction.Max(arr)
+                            pic.TopLeftCell.RowHeight = APP.WorksheetFunction.Max(picsizes)
                         Else
-                            PicToPixelWidths = APP.WorksheetFunction.Max(arr)
+                            PicToPixelWidths = APP.WorksheetFunction.Max(picsizes)
                             pic.TopLeftCell.ColumnWidth = Math.Round(Math.Round(PicToPixelWidths / 0.75 - IIf(PicToPixelWidths > 9, 5, 0), 0) / IIf(PicToPixelWidths > 9, 8, 13), 2) + IIf(DX.Checked = True, 0, 0.5)
                         End If
                     Else
