@@ -31,7 +31,7 @@ Public Class Form1
     End Sub
 
     '选择选项时如果使用的是
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Option4.CheckedChanged
+    Private Sub Option4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Option4.CheckedChanged
         HengXiang.Enabled = True
         ZhongXiang.Enabled = True
         Zimulu.Enabled = True
@@ -41,7 +41,7 @@ Public Class Form1
         Option3.Enabled = True
     End Sub
 
-    Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Option5.CheckedChanged
+    Private Sub Option5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Option5.CheckedChanged
         ' A selection that is taller than wide, or square, picks vertical layout. A wider one
         ' picks horizontal.
         If APP.Selection.Rows.count >= APP.Selection.Columns.count Then
