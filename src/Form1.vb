@@ -442,8 +442,6 @@ Public Class Form1
                         APP.ActiveCell.EntireColumn.AutoFit()
                     End If
                 End If
-                APP.ScreenUpdating = True ' 开始屏幕逐渐
-                APP.Calculation = Excel.XlCalculation.xlCalculationAutomatic
             Else
                 If TypeName(APP.Selection) <> "Range" Then
                     MsgBox("请选择单元格", vbInformation + vbOKOnly, "友情提示")
